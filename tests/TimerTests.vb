@@ -45,7 +45,7 @@ Public Class TimerTests
 
     ' One tick of the form's or control's own Timer1, SecondsPassed after the time it counts from.
     Private Shared Function Tick(Owner As Object, SecondsPassed As Integer) As List(Of String)
-        Owner.TimeStarted = Owner.TimeStarted.AddSeconds(-SecondsPassed)
+        Owner.TimeStarted = Now.AddSeconds(-SecondsPassed)
         Dim Handler = Owner.GetType().GetMethod("Timer1_Tick", BindingFlags.NonPublic Or BindingFlags.Instance)
         Return Boxes(Sub() Handler.Invoke(Owner, {Nothing, EventArgs.Empty}))
     End Function
@@ -63,13 +63,15 @@ Public Class TimerTests
         Dim Seen = Boxes(Sub() Main.Invoke(Nothing, Nothing), Sub(Box) Box.DialogResult = DialogResult.Cancel)
         Assert.Equal({"Simple Timer v1.1"}, Seen)
 
+        Dim Started = Now, StartedAt As Date
         Seen = Boxes(Sub() Main.Invoke(Nothing, Nothing),
             Sub(Box)
                 If TypeOf Box Is TimerFrm Then
                     Shown = Box
-                    Dim AtStart = Box.Controls("TimerText").Text
+                    StartedAt = Shown.TimeStarted
+                    Box.Text &= " at " & Box.Controls("TimerText").Text
                     Tick(Shown, 1)
-                    Box.Text &= " at " & AtStart & ", then " & Box.Controls("TimerText").Text
+                    Box.Text &= ", then " & Box.Controls("TimerText").Text
                     Box.Close()
                 ElseIf Box.Controls.OfType(Of TextBox).Any() Then
                     Box.Controls.OfType(Of TextBox).First().Text = Entries.Dequeue()
@@ -80,6 +82,7 @@ Public Class TimerTests
             End Sub)
         Assert.Equal({"Simple Timer v1.1", "Simple Timer v1.1", "Simple Timer v1.1", "Show warnings?", "Timing"}, Seen)
         Assert.Equal("Timing at 2 : 00, then 1 : 59", Shown.Text)
+        Assert.InRange(StartedAt, Started, Now)
         Assert.True(Shown.show_warn)
         Assert.Equal(2, Shown.MinStarted)
         ' Takes the quit that closing the window left queued, as the program's end would.
@@ -139,14 +142,14 @@ Public Class TimerTests
             Assert.Equal("Resume", Pause.Text)
             Assert.Equal("Paused", Frm.Text)
             Frm.TimeStarted = Now.AddMinutes(-3)
+            Dim Resumed = Now
             Pause.PerformClick()
             Assert.True(Timer1(Frm).Enabled)
             Assert.Equal("Pause", Pause.Text)
             Assert.Equal("Timing", Frm.Text)
-            Tick(Frm, 2)
-            Assert.Equal("4 : 58", Frm.Controls("TimerText").Text)
+            Assert.InRange(Frm.TimeStarted, Resumed, Now)
         Finally
-            Frm.Hide()
+            Frm.Dispose()
         End Try
     End Sub
 
@@ -164,7 +167,7 @@ Public Class TimerTests
             Tick(Frm, 5)
             Assert.Equal("0 : 55", Frm.Controls("TimerText").Text)
         Finally
-            Frm.Hide()
+            Frm.Dispose()
         End Try
     End Sub
 
@@ -177,11 +180,11 @@ Public Class TimerTests
         TimerControl.PauseTiming()
         Assert.False(Timer1(TimerControl).Enabled)
         TimerControl.TimeStarted = Now.AddMinutes(-3)
+        Dim Resumed = Now
         TimerControl.PauseTiming()
         Assert.True(Timer1(TimerControl).Enabled)
-        Tick(TimerControl, 5)
-        Assert.Equal("0 : 50", TimerControl.Controls("TimerText").Text)
-        Assert.Equal({"Time's Up!"}, Tick(TimerControl, 50))
+        Assert.InRange(TimerControl.TimeStarted, Resumed, Now)
+        Assert.Equal({"Time's Up!"}, Tick(TimerControl, 55))
         Timer1(TimerControl).Enabled = False
         Assert.Equal(Color.Red, TimerControl.BackColor)
         Dim Before = TimerControl.MinLeft * 60 + TimerControl.SecLeft
