@@ -58,11 +58,11 @@ Public Class TimerTests
     Public Sub StartAsksForWholeMinutesThenRunsTheTimerWindow()
         Dim Main = GetType(TimerFrm).Assembly.EntryPoint
         Dim Entries As New Queue(Of String)({"abc", "0", "2"})
-        Dim Shown As TimerFrm = Nothing
         ' Cancel ends the program with no window.
         Dim Seen = Boxes(Sub() Main.Invoke(Nothing, Nothing), Sub(Box) Box.DialogResult = DialogResult.Cancel)
         Assert.Equal({"Simple Timer v1.1"}, Seen)
 
+        Dim Shown As TimerFrm = Nothing
         Dim Started = Now, StartedAt As Date
         Seen = Boxes(Sub() Main.Invoke(Nothing, Nothing),
             Sub(Box)
@@ -117,8 +117,7 @@ Public Class TimerTests
     <Fact>
     Public Sub TimesUpThenCountsOvertimeInRed()
         Dim Frm = NewTimerFrm(1, False)
-        Tick(Frm, 59)
-        Assert.Equal({"Time's Up!"}, Tick(Frm, 1))
+        Assert.Equal({"Time's Up!"}, Tick(Frm, 60))
         Timer1(Frm).Enabled = False
         Assert.Equal(Color.Red, Frm.BackColor)
         Assert.False(Frm.Controls("Button1").Enabled)
@@ -173,7 +172,7 @@ Public Class TimerTests
 
     <Fact>
     Public Sub TimerControlCountsDownPausesAndCountsOvertime()
-        Dim TimerControl As New simpletimer.Timer With {.MinLeft = 1, .MinStarted = 1, .TimeStarted = Now}
+        Dim TimerControl As New simpletimer.Timer With {.MinLeft = 1, .MinStarted = 1}
         TimerControl.StartTiming()
         Tick(TimerControl, 5)
         Assert.Equal("0 : 55", TimerControl.Controls("TimerText").Text)
