@@ -48,13 +48,17 @@ Public Class Timer
                 MinLeft = MinLeft - 1 'TAKE ONE MINUTE FROM TOTAL MINUETES
                 SecLeft = SecLeft + 60 'ADD 60 SECONDS TO LSS SECONDS
             End If
-            '----- IF TIMER IS DONE!
-            If MinLeft <= 0 And SecLeft <= 0 Then
+            '----- IF TIMER IS DONE! (A TICK THAT PASSES 0 : 00 LEAVES MinLeft BELOW ZERO)
+            If MinLeft <= 0 And SecLeft <= 0 Or MinLeft < 0 Then
                 ' The timer is stopped while the modal box is open, so ticks do not stack up more
                 ' boxes.
                 Timer1.Enabled = False
                 MsgBox("Time's Up!", 4096 + 64, "Timer")
                 SecLeft = 0
+                MinLeft = 0
+                ' Overtime starts from 0 : 00, so this tick's time is not counted again below.
+                MinPassed = 0
+                SecPassed = 0
                 TimerText.Text = MinLeft.ToString + " : " + SecLeft.ToString
                 TimerText.Text = TimerText.Text.Replace(".0", "")
                 CountingUp = True

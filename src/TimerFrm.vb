@@ -40,12 +40,17 @@ Public Class TimerFrm
                 SecLeft = SecLeft + 60
             End If
 
-            If MinLeft <= 0 And SecLeft <= 0 Then
+            ' A tick that passes 0 : 00 leaves MinLeft below zero, and that is time up too.
+            If MinLeft <= 0 And SecLeft <= 0 Or MinLeft < 0 Then
                 ' The timer stops while the modal box is open so ticks cannot re-enter. The time
                 ' the box stays open still counts as overtime on the next tick.
                 Timer1.Enabled = False
                 MsgBox("Time's Up!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
                 SecLeft = 0
+                MinLeft = 0
+                ' Overtime starts from 0 : 00, so this tick's seconds are not counted again below.
+                TempMin = 0
+                TempSec = 0
                 TimerText.Text = MinLeft.ToString & " : " & SecLeft.ToString
                 TimerText.Text = TimerText.Text.Replace(".0", "")
                 CountingUp = True

@@ -117,7 +117,10 @@ Public Class TimerTests
     <Fact>
     Public Sub TimesUpThenCountsOvertimeInRed()
         Dim Frm = NewTimerFrm(1, False)
-        Assert.Equal({"Time's Up!"}, Tick(Frm, 60))
+        Tick(Frm, 59)
+        ' A tick that passes 0 : 00 is time up too.
+        Assert.Equal({"Time's Up!"}, Tick(Frm, 2))
+        Assert.Equal(0, Frm.MinLeft)
         Timer1(Frm).Enabled = False
         Assert.Equal(Color.Red, Frm.BackColor)
         Assert.False(Frm.Controls("Button1").Enabled)
@@ -183,7 +186,8 @@ Public Class TimerTests
         TimerControl.PauseTiming()
         Assert.True(Timer1(TimerControl).Enabled)
         Assert.InRange(TimerControl.TimeStarted, Resumed, Now)
-        Assert.Equal({"Time's Up!"}, Tick(TimerControl, 55))
+        Tick(TimerControl, 54)
+        Assert.Equal({"Time's Up!"}, Tick(TimerControl, 2))
         Timer1(TimerControl).Enabled = False
         Assert.Equal(Color.Red, TimerControl.BackColor)
         Dim Before = TimerControl.MinLeft * 60 + TimerControl.SecLeft
