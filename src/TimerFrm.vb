@@ -147,9 +147,17 @@ Public Class TimerFrm
         Me.BackColor = dcolor
         CountingUp = False
         Button1.Enabled = True
+        Button1.Text = "Pause"
+        Me.Text = "Timing"
+        bDidDoFiveMBox = False
+        DidDoTrhMbox = False
+        DidDoFiveMbox = False
+        DidDoTenMbox = False
+        DidDoFiftMbox = False
         TimerText.Text = StartMin.ToString & " : 00"
         MinLeft = StartMin
         SecLeft = 0
+        TimeStarted = Now
         Timer1.Enabled = True
     End Sub
 End Class

@@ -157,17 +157,28 @@ Public Class TimerTests
 
     <Fact>
     Public Sub ResetTimeStartsTheCountdownAgain()
-        Dim Frm = NewTimerFrm(1, False)
+        Dim Frm = NewTimerFrm(1, True)
         Frm.Show()
         Try
-            Tick(Frm, 60)
+            Dim Pause As Button = Frm.Controls("Button1"), Reset As Button = Frm.Controls("Button2")
             Timer1(Frm).Enabled = False
-            CType(Frm.Controls("Button2"), Button).PerformClick()
+            Assert.Equal({"30 Seconds Left!"}, Tick(Frm, 30))
+            Assert.Equal({"Time's Up!"}, Tick(Frm, 30))
+            Reset.PerformClick()
             Assert.Equal("1 : 00", Frm.Controls("TimerText").Text)
             Assert.Equal(Frm.dcolor, Frm.BackColor)
-            Assert.True(Frm.Controls("Button1").Enabled)
-            Tick(Frm, 5)
-            Assert.Equal("0 : 55", Frm.Controls("TimerText").Text)
+            Assert.True(Pause.Enabled)
+            ' Reset while paused restarts from now, and the count runs again.
+            Pause.PerformClick()
+            Frm.TimeStarted = Now.AddMinutes(-3)
+            Dim ResetAt = Now
+            Reset.PerformClick()
+            Timer1(Frm).Enabled = False
+            Assert.InRange(Frm.TimeStarted, ResetAt, Now)
+            Assert.Equal("Pause", Pause.Text)
+            Assert.Equal("Timing", Frm.Text)
+            Assert.Equal({"30 Seconds Left!"}, Tick(Frm, 30))
+            Assert.Equal("0 : 30", Frm.Controls("TimerText").Text)
         Finally
             Frm.Dispose()
         End Try
