@@ -117,12 +117,12 @@ Public Class TimerFrm
     Private DidDoFiveMbox As Boolean
     Private DidDoTrhMbox As Boolean
 
-    Private Sub Form2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub TimerFrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Closing this form ends the whole application.
         Application.Exit()
     End Sub
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub TimerFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         TimerText.Text = StartMin.ToString & " : 00"
         Timer1.Enabled = True
         CountingUp = False
