@@ -13,10 +13,10 @@ Public Class Timer
     Dim oneLoad As Boolean
     Dim iPause As Integer
 
-    Dim bDidDoFiveMBox As Boolean
+    Dim DidDoFiveLeftMbox As Boolean
     Dim DidDoTenMbox As Boolean
     Dim DidDoFiveMbox As Boolean
-    Dim DidDoTrhMbox As Boolean
+    Dim DidDoThirtyMbox As Boolean
  
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -65,17 +65,17 @@ Public Class Timer
                 Timer1.Enabled = True
             End If
             '----- 5 MIN WARNING
-            If MinLeft <= 4 And MinStarted >= 5 And bDidDoFiveMBox = False Then
+            If MinLeft <= 4 And MinStarted >= 5 And DidDoFiveLeftMbox = False Then
                 ' The flag is set even when Show_Warn is off, so each warning is considered only
                 ' once.
-                bDidDoFiveMBox = True
+                DidDoFiveLeftMbox = True
                 If Show_Warn = True Then
                     MsgBox("5 Minutes Left!", 4096 + 64, "Timer")
                 End If
             End If
             '----- 30 SEC WARNING
-            If MinLeft <= 0 And SecLeft <= 30 And DidDoTrhMbox = False Then
-                DidDoTrhMbox = True
+            If MinLeft <= 0 And SecLeft <= 30 And DidDoThirtyMbox = False Then
+                DidDoThirtyMbox = True
                 If Show_Warn = True Then
                     MsgBox("30 Seconds Left!", 4096 + 64, "Timer")
                 End If

@@ -58,15 +58,15 @@ Public Class TimerFrm
             End If
             ' This flag is separate from DidDoFiveMbox, which is for overtime. It is set even when
             ' warnings are off, so the warning never appears later.
-            If MinLeft <= 4 And MinStarted >= 5 And bDidDoFiveMBox = False Then
-                bDidDoFiveMBox = True
+            If MinLeft <= 4 And MinStarted >= 5 And DidDoFiveLeftMbox = False Then
+                DidDoFiveLeftMbox = True
                 If Me.show_warn Then
                     MsgBox("5 Minutes Left!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
                 End If
             End If
 
-            If MinLeft <= 0 And SecLeft <= 30 And DidDoTrhMbox = False Then
-                DidDoTrhMbox = True
+            If MinLeft <= 0 And SecLeft <= 30 And DidDoThirtyMbox = False Then
+                DidDoThirtyMbox = True
                 If Me.show_warn Then
                     MsgBox("30 Seconds Left!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
                 End If
@@ -95,8 +95,8 @@ Public Class TimerFrm
                 DidDoTenMbox = True
                 MsgBox("10 Minutes Overtime!!!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer - Overtime!!!")
             End If
-            If MinLeft >= 15 And DidDoFiftMbox = False Then
-                DidDoFiftMbox = True
+            If MinLeft >= 15 And DidDoFifteenMbox = False Then
+                DidDoFifteenMbox = True
                 MsgBox("15 Minutes Overtime!!!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer - Overtime!!!")
             End If
 
@@ -112,10 +112,10 @@ Public Class TimerFrm
 
     End Sub
     Private DidDoTenMbox As Boolean
-    Private DidDoFiftMbox As Boolean
-    Private bDidDoFiveMBox As Boolean
+    Private DidDoFifteenMbox As Boolean
+    Private DidDoFiveLeftMbox As Boolean
     Private DidDoFiveMbox As Boolean
-    Private DidDoTrhMbox As Boolean
+    Private DidDoThirtyMbox As Boolean
 
     Private Sub TimerFrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Closing this form ends the whole application.
@@ -149,11 +149,11 @@ Public Class TimerFrm
         Button1.Enabled = True
         Button1.Text = "Pause"
         Me.Text = "Timing"
-        bDidDoFiveMBox = False
-        DidDoTrhMbox = False
+        DidDoFiveLeftMbox = False
+        DidDoThirtyMbox = False
         DidDoFiveMbox = False
         DidDoTenMbox = False
-        DidDoFiftMbox = False
+        DidDoFifteenMbox = False
         TimerText.Text = StartMin.ToString & " : 00"
         MinLeft = StartMin
         SecLeft = 0
