@@ -53,7 +53,7 @@ Public Class Timer
                 ' The timer is stopped while the modal box is open, so ticks do not stack up more
                 ' boxes.
                 Timer1.Enabled = False
-                MsgBox("Time's Up!", 4096 + 64, "Timer")
+                MsgBox("Time's Up!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
                 SecLeft = 0
                 MinLeft = 0
                 ' Overtime starts from 0 : 00, so this tick's time is not counted again below.
@@ -70,14 +70,14 @@ Public Class Timer
                 ' once.
                 DidDoFiveLeftMbox = True
                 If Show_Warn = True Then
-                    MsgBox("5 Minutes Left!", 4096 + 64, "Timer")
+                    MsgBox("5 Minutes Left!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
                 End If
             End If
             '----- 30 SEC WARNING
             If MinLeft <= 0 And SecLeft <= 30 And DidDoThirtyMbox = False Then
                 DidDoThirtyMbox = True
                 If Show_Warn = True Then
-                    MsgBox("30 Seconds Left!", 4096 + 64, "Timer")
+                    MsgBox("30 Seconds Left!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
                 End If
             End If
             TimerText.Text = MinLeft.ToString + " : " + SecLeft.ToString + "."
@@ -95,11 +95,11 @@ Public Class Timer
             ' Overtime alerts ignore Show_Warn.
             If MinLeft >= 5 And DidDoFiveMbox = False Then
                 DidDoFiveMbox = True
-                MsgBox("5 Minutes Overtime!!!", 4096 + 64, "Timer")
+                MsgBox("5 Minutes Overtime!!!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
             End If
             If MinLeft >= 10 And DidDoTenMbox = False Then
                 DidDoTenMbox = True
-                MsgBox("10 Minutes Overtime!!!", 4096 + 64, "Timer")
+                MsgBox("10 Minutes Overtime!!!", MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Timer")
             End If
 
             TimerText.Text = MinLeft.ToString + " : " + SecLeft.ToString + "."
