@@ -23,12 +23,10 @@ Public Class Timer
         '----- SETUP PRIVATE VAIRABLE USED (NOT TO BE MODIFYED OR CHECKED!)
         Dim MinPassed As Integer
         '----- EVAUATE TOTAL TIME PASSED
-        Dim theTimeNow As DateTime
-        theTimeNow = Now
         Dim SecPassed As Integer
         ' TimeStarted is moved forward only by the whole minutes and seconds counted here, so each
         ' tick measures from where the last one stopped and no time is counted twice.
-        SecPassed = DateDiff(DateInterval.Second, TimeStarted, theTimeNow)
+        SecPassed = DateDiff(DateInterval.Second, TimeStarted, Now)
         '----- HOW MANY MINUTES HAVE PASSED?
         While SecPassed >= 60
             ' Splits the elapsed seconds, e.g. 125 s gives 2 min 5 s, so SecPassed stays below 60.

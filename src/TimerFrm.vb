@@ -15,10 +15,8 @@ Public Class TimerFrm
 
         Dim TempMin As Integer
         Dim TempSec As Integer
-        Dim timetmp As DateTime
 
-        timetmp = Now
-        TempSec = DateDiff(DateInterval.Second, TimeStarted, timetmp)
+        TempSec = DateDiff(DateInterval.Second, TimeStarted, Now)
         While TempSec >= 60
             TempMin = TempMin + 1
             TempSec = TempSec - 60
